@@ -11,10 +11,6 @@ Partial Public Class GARVEVEL_APP
 
 #Region " USB HID EVENTS "
 
-    ' Defines the vendor and product ID of the HID device to connect to.
-    Private Const VendorID1 = 6017
-    Private Const ProductID1 = 2032
-
     ''' <summary>
     ''' End stops the process at once and skips any pending Finally blocks, so the HID link, serial
     ''' port, socket and mutex are all closed before this point.
@@ -365,6 +361,22 @@ Partial Public Class GARVEVEL_APP
         Else
 
 
+        End If
+    End Sub
+
+    Private Sub RadioButton_Open_File_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton_Open_File.CheckedChanged
+        ' A data file written by SAVE FILE goes back into the text box; its header and end lines
+        ' start with "'", so a later SAVE FILE leaves them out again.
+        If Me.RadioButton_Open_File.Checked = True Then
+            OpenFileDialog1.InitialDirectory = System.IO.Directory.GetCurrentDirectory
+            OpenFileDialog1.Filter = "TXT Files (*.txt*)|*.txt"
+            If OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                sr = New StreamReader(OpenFileDialog1.FileName)
+                OpenString = sr.ReadToEnd()
+                sr.Close()
+                TextBox_INPUT.AppendText(OpenString & vbCrLf)
+            End If
+            Me.RadioButton1.Checked = True
         End If
     End Sub
 

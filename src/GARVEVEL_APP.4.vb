@@ -4,12 +4,6 @@ Imports System.Threading
 Partial Public Class GARVEVEL_APP
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Every hidWriteEx call in this form addresses the device by this vendor and product pair.
-    ''' </summary>
-    Const VendorID1 As Integer = &H1781&
-    Const ProductID1 As Integer = &H7F0&
-
 
     ''' <summary>
     ''' Reads every stored setting with one request per value, in a fixed order. Each request waits

@@ -1,9 +1,6 @@
 Partial Public Class GARVEVEL_APP
     Inherits System.Windows.Forms.Form
 
-    Private Const VendorID1 As Integer = 6017
-    Private Const ProductID1 As Integer = 2032
-
     Private WithEvents RectangleShape10 As Microsoft.VisualBasic.PowerPacks.RectangleShape
 
     Private Sub Button_server_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_server.Click
