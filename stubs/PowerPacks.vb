@@ -26,10 +26,6 @@ Namespace Microsoft.VisualBasic.PowerPacks
         Public Property BorderColor As Color = SystemColors.WindowText
 
         Friend MustOverride Sub Draw(ByVal g As Graphics)
-
-        Protected Sub Repaint()
-            If Container IsNot Nothing AndAlso Container.Parent IsNot Nothing Then Container.Parent.Invalidate()
-        End Sub
     End Class
 
     Public Class RectangleShape
@@ -48,6 +44,7 @@ Namespace Microsoft.VisualBasic.PowerPacks
                 Return shapeLocation
             End Get
             Set(ByVal value As Point)
+                Repaint()
                 shapeLocation = value
                 Repaint()
             End Set
@@ -58,10 +55,20 @@ Namespace Microsoft.VisualBasic.PowerPacks
                 Return shapeSize
             End Get
             Set(ByVal value As Size)
+                Repaint()
                 shapeSize = value
                 Repaint()
             End Set
         End Property
+
+        ''' <summary>
+        ''' Has the parent repaint the area the rectangle covers, border included.
+        ''' </summary>
+        Private Sub Repaint()
+            Dim bounds As New Rectangle(shapeLocation, shapeSize)
+            bounds.Inflate(1, 1)
+            If Container IsNot Nothing AndAlso Container.Parent IsNot Nothing Then Container.Parent.Invalidate(bounds)
+        End Sub
 
         Friend Overrides Sub Draw(ByVal g As Graphics)
             Dim bounds As New Rectangle(shapeLocation, shapeSize)

@@ -54,10 +54,13 @@ Friend Class TrackingUnit
             If records.Count > 0 Then Return records.Dequeue()
             records = Nothing
             Return "'255"
-        ElseIf data = &HD OrElse data = &HE Then
-            lines = ReadLines(If(data = &HD, "realtime1.txt", "realtime2.txt"))
-            nextLine = 0
-        ElseIf data = &HF OrElse data = &H10 Then
+        ElseIf data >= &HD AndAlso data <= &H10 Then
+            ' Real time mode 1 (&HD) or 2 (&HE) answers with the mode's first line, and each poll
+            ' (&HF, &H10) with the next one.
+            If data <= &HE Then
+                lines = ReadLines(If(data = &HD, "realtime1.txt", "realtime2.txt"))
+                nextLine = 0
+            End If
             If lines.Length = 0 Then Return "NO FIX"
             nextLine += 1
             Return lines((nextLine - 1) Mod lines.Length)

@@ -96,6 +96,19 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub CancelledDownloadAndFormatSendNothing()
+        Dim before = Ui.Read(Function() form.TextBox_INPUT.TextLength)
+        Ui.Answer("Cancel")
+        Ui.Act(Sub() form.RadioButton_DOWNLOAD_MEMORY.Checked = True)
+        Assert.True(Ui.Read(Function() form.RadioButton1.Checked))
+        Ui.Answer("Cancel")
+        Ui.Act(Sub() form.RadioButton_FORMAT_MEMORY.Checked = True)
+        Assert.Equal({"FORMAT MEMORY - ARE YOU SURE"}, Ui.Messages)
+        Assert.True(Ui.Read(Function() form.RadioButton1.Checked))
+        Assert.Empty(NewLines(before))
+    End Sub
+
+    <Fact>
     Public Sub RealTime1ShowsTheUnitsLinesOnEachTick()
         File.WriteAllLines(Path.Combine(Ui.WorkDir, "realtime1.txt"), {"111111,45.000001,15.000001,100.0m", "111113,45.000002,15.000002,101.0m"})
         Dim before = Ui.Read(Function() form.TextBox_INPUT.TextLength)

@@ -14,17 +14,16 @@ Friend Module Ui
     Friend ReadOnly WorkDir As String = Path.Combine(Path.GetTempPath(), "gardetro-" & Guid.NewGuid().ToString("N"))
     Friend ReadOnly Messages As New List(Of String)()
     Private ReadOnly Answers As New Queue(Of String)()
-    Private mainForm As GARVEVEL_APP
+    Private ReadOnly Started As New Lazy(Of GARVEVEL_APP)(AddressOf Start)
     Private WithEvents DialogTimer As System.Windows.Forms.Timer
 
     Friend ReadOnly Property Form As GARVEVEL_APP
         Get
-            If mainForm Is Nothing Then Start()
-            Return mainForm
+            Return Started.Value
         End Get
     End Property
 
-    Private Sub Start()
+    Private Function Start() As GARVEVEL_APP
         Directory.CreateDirectory(WorkDir)
         For Each name In {"1.txt", "memory.txt", "realtime1.txt", "realtime2.txt"}
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name), Path.Combine(WorkDir, name))
@@ -32,14 +31,19 @@ Friend Module Ui
         ' A log over 3 MB, which the form offers to clear when it is shown; the timer answers OK.
         File.WriteAllLines(Path.Combine(WorkDir, "temp.log"), Enumerable.Repeat(New String("x"c, 99), 36000))
         Directory.SetCurrentDirectory(WorkDir)
+        Dim mainForm As GARVEVEL_APP = Nothing
         Dim ready As New ManualResetEventSlim()
         Dim thread As New Thread(
             Sub()
                 Dim started As EventHandler = Nothing
                 started = Sub()
+                              If mainForm Is Nothing Then
+                                  mainForm = Global.GARDETRO.My.MyProject.Forms.GARVEVEL_APP
+                                  DialogTimer = New System.Windows.Forms.Timer() With {.Interval = 100, .Enabled = True}
+                              End If
+                              ' Ready once the dialogs of the start are answered.
+                              If Application.OpenForms.Count > 1 Then Return
                               RemoveHandler Application.Idle, started
-                              mainForm = Global.GARDETRO.My.MyProject.Forms.GARVEVEL_APP
-                              DialogTimer = New System.Windows.Forms.Timer() With {.Interval = 100, .Enabled = True}
                               ready.Set()
                           End Sub
                 AddHandler Application.Idle, started
@@ -48,7 +52,8 @@ Friend Module Ui
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
         ready.Wait()
-    End Sub
+        Return mainForm
+    End Function
 
     ''' <summary>
     ''' Runs the action on the UI thread and waits for it.
@@ -90,7 +95,7 @@ Friend Module Ui
     Private Sub DialogTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles DialogTimer.Tick
         For Each dialog As Form In Application.OpenForms
             Dim buttons = AllControls(dialog).OfType(Of Button)().ToList()
-            If dialog Is mainForm OrElse Not dialog.Visible OrElse buttons.Count = 0 Then Continue For
+            If TypeOf dialog Is GARVEVEL_APP OrElse Not dialog.Visible OrElse buttons.Count = 0 Then Continue For
             Dim answer As String = "OK"
             SyncLock Answers
                 If Answers.Count > 0 Then answer = Answers.Dequeue()
