@@ -366,7 +366,8 @@ Partial Public Class GARVEVEL_APP
 
     Private Sub RadioButton_Open_File_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton_Open_File.CheckedChanged
         ' A data file written by SAVE FILE goes back into the text box; its header and end lines
-        ' start with "'", so a later SAVE FILE leaves them out again.
+        ' start with "'", so a later SAVE FILE leaves them out again. The text ends in exactly one
+        ' line break, as SAVE FILE reads every line but the last as data.
         If Me.RadioButton_Open_File.Checked = True Then
             OpenFileDialog1.InitialDirectory = System.IO.Directory.GetCurrentDirectory
             OpenFileDialog1.Filter = "TXT Files (*.txt*)|*.txt"
@@ -374,7 +375,7 @@ Partial Public Class GARVEVEL_APP
                 sr = New StreamReader(OpenFileDialog1.FileName)
                 OpenString = sr.ReadToEnd()
                 sr.Close()
-                TextBox_INPUT.AppendText(OpenString & vbCrLf)
+                TextBox_INPUT.AppendText(OpenString.TrimEnd(ControlChars.Cr, ControlChars.Lf) & vbCrLf)
             End If
             Me.RadioButton1.Checked = True
         End If

@@ -29,9 +29,7 @@ Public Class FileTests
         Assert.Equal("'*********************************** END OF DATA *****************************", text(text.Length - 2))
         Assert.True(Ui.Read(Function() form.RadioButton1.Checked))
 
-        Dim kml = File.ReadAllText(Path.Combine(Ui.WorkDir, "trip.kml"))
-        Dim coordinates = kml.Substring(kml.IndexOf("<coordinates>") + 13, kml.IndexOf("</coordinates>") - kml.IndexOf("<coordinates>") - 13)
-        Assert.Equal({"15.200000,45.100000,120.50", "15.200300,45.100200,121.00"}, coordinates.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(point) point.Trim()).Where(Function(point) point <> ""))
+        Assert.Equal({"15.200000,45.100000,120.50", "15.200300,45.100200,121.00"}, Points("trip.kml"))
     End Sub
 
     <Fact>
@@ -46,15 +44,23 @@ Public Class FileTests
     End Sub
 
     <Fact>
-    Public Sub OpenPutsASavedFilesDataLinesBack()
-        Fill()
-        Save("reopen.txt")
+    Public Sub OpenedFileEndingInALineBreakSavesAgain()
+        File.WriteAllText(Path.Combine(Ui.WorkDir, "own.txt"), "'my own trip file" & vbCrLf & "093000,43.508100,16.440200,12.0m" & vbCrLf & "NO FIX" & vbCrLf &
+                                                              "093010,43.508300,16.440500,14.5m" & vbCrLf & "'*** END OF DATA ***" & vbCrLf)
         Ui.Act(Sub() form.TextBox_INPUT.Clear())
-        Ui.Answer("reopen.txt")
+        Ui.Answer("own.txt")
         Ui.Act(Sub() form.RadioButton_Open_File.Checked = True)
-        Dim lines = Ui.Read(Function() form.TextBox_INPUT.Lines)
-        Assert.Equal({"101010,45.100000,15.200000,120.5m", "NO FIX", "101030,45.100200,15.200300,121m"}, lines.Where(Function(line) line <> "" AndAlso Not line.StartsWith("'")))
         Assert.True(Ui.Read(Function() form.RadioButton1.Checked))
+        Save("copy.txt")
+        Dim text = File.ReadAllLines(Path.Combine(Ui.WorkDir, "copy.txt"))
+        Assert.Equal({"093000,43.508100,16.440200,12.0m", "NO FIX", "093010,43.508300,16.440500,14.5m"}, text.Where(Function(line) Not line.StartsWith("'")))
+        Assert.Equal({"16.440200,43.508100,12.00", "16.440500,43.508300,14.50"}, Points("copy.kml"))
     End Sub
+
+    Private Function Points(ByVal name As String) As IEnumerable(Of String)
+        Dim kml = File.ReadAllText(Path.Combine(Ui.WorkDir, name))
+        Dim coordinates = kml.Substring(kml.IndexOf("<coordinates>") + 13, kml.IndexOf("</coordinates>") - kml.IndexOf("<coordinates>") - 13)
+        Return coordinates.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(point) point.Trim()).Where(Function(point) point <> "")
+    End Function
 
 End Class
