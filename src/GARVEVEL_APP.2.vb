@@ -104,9 +104,10 @@ Partial Public Class GARVEVEL_APP
         usbinbuffer = System.Text.Encoding.ASCII.GetString(TempBuffer).Trim.Replace(Chr(0), "")
 
         ' A report starting with "@" is appended without a line break, so the next report
-        ' continues the same line. Every "@" in the text is removed, not only the first.
+        ' continues the same line. Every "@" in the text is removed, not only the first, and the
+        ' zero padding is removed as above.
         If Strings.Left(usbinbuffer, 1) = "@" Then
-            usbinbuffer = System.Text.Encoding.ASCII.GetString(TempBuffer).Trim.Replace("@", "")
+            usbinbuffer = System.Text.Encoding.ASCII.GetString(TempBuffer).Trim.Replace("@", "").Replace(Chr(0), "")
             TextBox_INPUT.AppendText(usbinbuffer)
         Else
             TextBox_INPUT.AppendText(usbinbuffer & vbCrLf)
@@ -173,16 +174,18 @@ Partial Public Class GARVEVEL_APP
 
 
             '//// OVERWRITE LOG FILE ///////////////////
-            If MsgBox("LOG FILE IS " & megabytes & "MB, CLEAR LOG FILE?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.Question, "MESSAGE") = MsgBoxResult.Cancel Then Exit Sub
-            Try
-                ' False overwrites the log. The fresh log starts with one "'"-prefixed date line,
-                ' the same marker used for non-data lines.
-                sw = My.Computer.FileSystem.OpenTextFileWriter(Directory.GetCurrentDirectory & "\temp.log", False)
-                sw.WriteLine("'" + Format(Now(), "General Date"))
-                sw.Close()
-            Catch ex As Exception
-                MsgBox("THE temp.log FILE CAN NOT BE OPENED." & vbCrLf & ex.Message, , "TEMP.LOG")
-            End Try
+            ' Cancel keeps the log; the bars below are reset either way.
+            If MsgBox("LOG FILE IS " & megabytes & "MB, CLEAR LOG FILE?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.Question, "MESSAGE") = MsgBoxResult.Ok Then
+                Try
+                    ' False overwrites the log. The fresh log starts with one "'"-prefixed date line,
+                    ' the same marker used for non-data lines.
+                    sw = My.Computer.FileSystem.OpenTextFileWriter(Directory.GetCurrentDirectory & "\temp.log", False)
+                    sw.WriteLine("'" + Format(Now(), "General Date"))
+                    sw.Close()
+                Catch ex As Exception
+                    MsgBox("THE temp.log FILE CAN NOT BE OPENED." & vbCrLf & ex.Message, , "TEMP.LOG")
+                End Try
+            End If
 
         End If
 
@@ -196,9 +199,10 @@ Partial Public Class GARVEVEL_APP
             If TextBox_INPUT.Text <> "" Then
                 temp_string_array = Me.TextBox_INPUT.Lines
                 ' Text appended with a trailing CrLf leaves an empty last element, so the element
-                ' before it is the newest complete line. The log is reopened in append mode for
-                ' every line.
-                If temp_string_array(UBound(temp_string_array) - 1) <> "" Then
+                ' before it is the newest complete line. Text appended without one (a report
+                ' starting with "@") leaves the line unfinished, and nothing is logged until it
+                ' ends. The log is reopened in append mode for every line.
+                If temp_string_array(UBound(temp_string_array)) = "" And temp_string_array(UBound(temp_string_array) - 1) <> "" Then
                     sw = My.Computer.FileSystem.OpenTextFileWriter(Directory.GetCurrentDirectory & "\temp.log", True)
                     sw.WriteLine(temp_string_array(UBound(temp_string_array) - 1))
                     sw.Close()
@@ -299,24 +303,27 @@ Partial Public Class GARVEVEL_APP
                     temp_string_array(i) = Trim(temp_string_array(i))
                     SaveString = SaveString & temp_string_array(i) & vbCrLf
 
-                    ' "NO FIX" lines are kept in the text file but give no KML point.
+                    ' "NO FIX" lines, and lines of fewer than four fields (an empty line or a
+                    ' reply that is no record), are kept in the text file but give no KML point.
                     If temp_string_array(i) <> "NO FIX" Then
                         '############### KML OTHER PART ############################
                         temp_string_array(i) = temp_string_array(i).Replace(",", ";")
                         temp_string_array(i) = temp_string_array(i).Replace("m", "")
                         CH = temp_string_array(i).Split(StringSeparators, StringSplitOptions.None)
 
-                        ' CH(3) is converted to Double with the current culture, while the output
-                        ' uses the invariant culture with two decimals, so 245.5 is written as
-                        ' 245.50.
-                        alt = CH(3)
+                        If UBound(CH) >= 3 Then
+                            ' CH(3) is converted to Double with the current culture, while the output
+                            ' uses the invariant culture with two decimals, so 245.5 is written as
+                            ' 245.50.
+                            alt = CH(3)
 
-                        lat = CH(1)
-                        lon = CH(2)
+                            lat = CH(1)
+                            lon = CH(2)
 
-                        ' KML coordinates are ordered longitude, latitude, altitude, one point per
-                        ' line.
-                        SaveString1 = SaveString1 + "          " + lon + "," + lat + "," + alt.ToString("0.00", CultureInfo.InvariantCulture) + vbCrLf
+                            ' KML coordinates are ordered longitude, latitude, altitude, one point per
+                            ' line.
+                            SaveString1 = SaveString1 + "          " + lon + "," + lat + "," + alt.ToString("0.00", CultureInfo.InvariantCulture) + vbCrLf
+                        End If
                         '############### KML OTHER PART ############################
                     End If
                 End If
@@ -351,6 +358,10 @@ Partial Public Class GARVEVEL_APP
                 temp_string = temp_string.Replace(".TXT", ".KML")
                 My.Computer.FileSystem.WriteAllText(temp_string, SaveString1, False)
                 '############### KML START END PART ###########################
+            Else
+                ' A cancelled file dialog saves nothing, and no "FILE SAVED" follows.
+                Me.RadioButton1.Checked = True
+                Exit Sub
             End If
             If MsgBox("FILE SAVED", MsgBoxStyle.Exclamation, "MESSAGE") = MsgBoxResult.Ok Then
                 Me.RadioButton1.Checked = True
@@ -447,8 +458,8 @@ Partial Public Class GARVEVEL_APP
     End Sub
 
     ''' <summary>
-    ''' The connection check comes before the Checked test, so this handler's message can appear on
-    ''' uncheck as well as check.
+    ''' The connection check comes before the Checked test. The message appears on check only, as
+    ''' the uncheck that moving to RadioButton1 raises runs this handler again.
     ''' </summary>
     Private Sub RadioButton_FORMAT_MEMORY_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton_FORMAT_MEMORY.CheckedChanged
         If Me.Button_BREO_M.BackColor = Color.Green Then
@@ -494,7 +505,7 @@ Partial Public Class GARVEVEL_APP
             Else
             End If
 
-        Else
+        ElseIf RadioButton_FORMAT_MEMORY.Checked = True Then
             If MsgBox("USB NOT CONNECTED", MsgBoxStyle.Exclamation, "MESSAGE") = MsgBoxResult.Ok Then
                 Me.RadioButton1.Checked = True
 

@@ -9,8 +9,8 @@ Partial Public Class GARVEVEL_APP
     ''' Checks every required field before anything is sent, so a missing entry stops the handler
     ''' with nothing written to the unit. After that, each setting goes out as a command byte
     ''' followed by its value. Numbers are sent one byte per command, low byte first. Text is sent
-    ''' one byte per character, then &amp;HD and &amp;HFF. The numeric parsing happens between
-    ''' writes, so bad numeric text throws after earlier settings have already reached the unit.
+    ''' one byte per character, then &amp;HD and &amp;HFF. The numeric fields are checked up front
+    ''' too, so text that is no whole number from 0 up stops the handler before anything is sent.
     ''' </summary>
     Private Sub Button_APLLY_SETTINGS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_APLLY_SETTINGS.Click
         ' read_bt is set before validation and cleared only on the last line, so any Exit Sub
@@ -25,7 +25,7 @@ Partial Public Class GARVEVEL_APP
             End If
         End If
 
-        If TextBox_APN_Port.Text = "" Then
+        If Not UInteger.TryParse(TextBox_APN_Port.Text, Nothing) Then
             If MsgBox("ENTER TCP PORT", vbExclamation + vbOKOnly, "MESSAGE") = MsgBoxResult.Ok Then
                 Exit Sub
             End If
@@ -42,7 +42,7 @@ Partial Public Class GARVEVEL_APP
             End If
         End If
 
-        If TextBox_SMS_FRQ.Text = "" Then
+        If Not UInteger.TryParse(TextBox_SMS_FRQ.Text, Nothing) Then
             If MsgBox("ENTER SMS FRQ", vbExclamation + vbOKOnly, "MESSAGE") = MsgBoxResult.Ok Then
                 Exit Sub
             End If
@@ -55,7 +55,7 @@ Partial Public Class GARVEVEL_APP
         End If
 
 
-        If TextBox_RADIUS.Text = "" Then
+        If Not UInteger.TryParse(TextBox_RADIUS.Text, Nothing) Then
             If MsgBox("ENTER BORDER RADIUS", vbExclamation + vbOKOnly, "MESSAGE") = MsgBoxResult.Ok Then
                 Exit Sub
             End If
@@ -130,9 +130,14 @@ Partial Public Class GARVEVEL_APP
             End If
         End If
 
+        If ComboBox_MEM.SelectedIndex < 0 Then
+            If MsgBox("SELECT MEMORY RECORD INTERVAL", vbExclamation + vbOKOnly, "MESSAGE") = MsgBoxResult.Ok Then
+                Exit Sub
+            End If
+        End If
 
-        ' With nothing selected (-1) this block is skipped without a message, and the data mode
-        ' byte sent below is then 1.
+        ' With nothing selected (-1) the user is asked to select a data mode, as for the output
+        ' mode above.
         If ComboBox_DATA_MODE.SelectedIndex >= 0 Then
 
             If ComboBox_DATA_MODE.SelectedIndex = 0 Then
@@ -143,6 +148,10 @@ Partial Public Class GARVEVEL_APP
                 If MsgBox("SELECT DATA MODE", vbExclamation + vbOKOnly, "MESSAGE") = MsgBoxResult.Ok Then
                     Exit Sub
                 End If
+            End If
+        Else
+            If MsgBox("SELECT DATA MODE", vbExclamation + vbOKOnly, "MESSAGE") = MsgBoxResult.Ok Then
+                Exit Sub
             End If
         End If
         '********************************************************************WRITE SMS PHONE NUMBER         
@@ -273,8 +282,8 @@ Partial Public Class GARVEVEL_APP
         '********************************************************************WRITE SMS PERIOD
 
         temp_uint = UInteger.Parse(TextBox_SMS_FRQ.Text)
-        ' UInteger.Parse above throws FormatException for non-numeric text and OverflowException
-        ' for negatives. Storing the result in the Integer temp_uint also overflows above
+        ' The check at the top let only whole numbers from 0 up through, so UInteger.Parse does not
+        ' throw here. Storing the result in the Integer temp_uint still overflows above
         ' 2147483647. BitConverter follows machine byte order, which is little-endian on Windows
         ' x86/x64, so bytes(0) is the low byte.
         bytes = BitConverter.GetBytes(temp_uint)
@@ -362,8 +371,7 @@ Partial Public Class GARVEVEL_APP
         WaitForData()
 
         BufferOut(0) = 0
-        ' ComboBox_MEM is not among the checks above. With no item selected, -1 does not fit a
-        ' Byte and this assignment throws.
+        ' The check at the top made sure an item is selected, as -1 would not fit a Byte.
         BufferOut(1) = ComboBox_MEM.SelectedIndex
         TextBox_INPUT.AppendText("'S:" & BufferOut(1).ToString & vbNewLine)
         hidWriteEx(VendorID1, ProductID1, BufferOut(0))
@@ -451,7 +459,7 @@ Partial Public Class GARVEVEL_APP
         WaitForData()
 
         BufferOut(0) = 0
-        ' Any index other than 0, including -1, sends 1.
+        ' Index 1 sends 1; -1 was refused at the top.
         If ComboBox_DATA_MODE.SelectedIndex = 0 Then
             BufferOut(1) = CByte("0")
         Else

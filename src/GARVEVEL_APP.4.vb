@@ -462,6 +462,7 @@ Partial Public Class GARVEVEL_APP
     Private Sub RadioButton_DOWNLOAD_MEMORY_CheckedChanged(sender As System.Object, _
                                              e As System.EventArgs) _
                                              Handles RadioButton_DOWNLOAD_MEMORY.CheckedChanged
+        Dim deadline As Date
 
 
         If (RadioButton_DOWNLOAD_MEMORY.Checked = True) Then
@@ -488,9 +489,10 @@ Partial Public Class GARVEVEL_APP
                 Call HIDDLLInterface.hidWriteEx(VendorID1, ProductID1, BufferOut(0))
 
                 ' DoEvents keeps the form responsive and lets the receive path set DataReceived.
-                ' There is no timeout, so the loop keeps spinning until a reply comes. Other
-                ' controls stay clickable while it waits.
-                Do Until (DataReceived = True)
+                ' The loop spins until a reply comes, or 5 s pass with none from a unit that was
+                ' unplugged or stopped answering. Other controls stay clickable while it waits.
+                deadline = Now.AddSeconds(5)
+                Do Until (DataReceived = True) Or (Now > deadline)
                     Application.DoEvents()
                 Loop
                 DataReceived = False
@@ -499,23 +501,25 @@ Partial Public Class GARVEVEL_APP
 
                 d = 0
                 ' Sends at most &HD1D (3357) requests, one reply each, unless a reply starting
-                ' with "'255" ends it sooner.
+                ' with "'255", or a request left 5 s without a reply, ends it sooner.
                 Do Until (d = &HD1D)
                     BufferOut(0) = 0
                     ' &H63 is 99, the same code the settings read sends first.
                     BufferOut(1) = &H63
                     TextBox_INPUT.AppendText("'S: 99" + vbCrLf)
                     Call HIDDLLInterface.hidWriteEx(VendorID1, ProductID1, BufferOut(0))
-                    Do Until (DataReceived = True)
+                    deadline = Now.AddSeconds(5)
+                    Do Until (DataReceived = True) Or (Now > deadline)
                         Application.DoEvents()
                     Loop
+                    If DataReceived = False Then Exit Do
                     DataReceived = False
                     d = d + 1
                     ' Tested on the raw reply, which still carries the leading apostrophe that the
                     ' settings read strips.
                     If (Strings.Left(line, Len("'255")) = "'255") Then
                         ''MEMORY FULL 
-                        Exit Sub
+                        Exit Do
                     End If
                 Loop
 

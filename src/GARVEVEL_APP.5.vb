@@ -5,14 +5,17 @@ Partial Public Class GARVEVEL_APP
 
     Private Sub Button_server_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_server.Click
         If Button_server.Text = "START" Then
+            ' The port text must be a whole number, or the server does not start.
+            If Not Integer.TryParse(TextBox_TCP_Port.Text, Nothing) Then
+                MsgBox("ENTER TCP PORT", vbExclamation + vbOKOnly, "MESSAGE")
+                Exit Sub
+            End If
 
             ' Listen needs the control closed, so any earlier listen or connection is dropped
             ' first.
             Winsock1.Close()            ' make sure the current connection is closed
             temp_string = Winsock1.LocalIP.ToString
             TextBox_INPUT.AppendText("'Local IP: " & temp_string & vbNewLine)
-            ' The port text must be a whole number, or this line throws before the control
-            ' listens.
             Winsock1.LocalPort = CType(TextBox_TCP_Port.Text, Integer)
             TextBox_INPUT.AppendText("'Local Port: " & TextBox_TCP_Port.Text & vbNewLine)
             Winsock1.Listen()       ' Set it in Listen mode
@@ -42,7 +45,8 @@ Partial Public Class GARVEVEL_APP
             sleep(600)
             ' Processes exactly the first 83 lines, about 1 s apart, since sleep(100) is 101 × 10
             ' ms. DoEvents lets TCP data and a STOP click be handled mid-loop, and those handlers
-            ' share data and parse_GPS with this loop.
+            ' share data with this loop. Each line is split into an array of its own, as the
+            ' redraws pump messages mid-line; GPGGA_to_GPRMC is handed that array.
             For j As Integer = 0 To 82
                 Application.DoEvents()                      ' wait
 
@@ -52,7 +56,7 @@ Partial Public Class GARVEVEL_APP
                 data = Trim(data)
                 data = Trim(data)
                 TextBox_INPUT.AppendText(data)
-                parse_GPS = data.Split(GPS_parse_separator, StringSplitOptions.None)
+                Dim parse_GPS As String() = data.Split(GPS_parse_separator, StringSplitOptions.None)
                 ' VERIFY IF BATTERY OR SIGNAL STRENGTH SHOULD BE UPDATED AND IF THE GPRMC STRING SHOULD BE CREATED
                 If (parse_GPS(0) = "'NO FIX") Or (parse_GPS(0) = "'FIX NV") Then
                     parse_GPS(10) = parse_GPS(10).Trim.Replace("'", "")
@@ -92,6 +96,7 @@ Partial Public Class GARVEVEL_APP
                 If parse_GPS(0) = "'FIX V" Then
                     ' This strips the UTC:, LAT: and LONG: prefixes from fields 1, 2 and 4 in
                     ' place, so the replacements below find them already gone.
+                    Me.parse_GPS = parse_GPS
                     GPGGA_to_GPRMC()
                     If CheckBox_COM.Checked Then
                         If SerialPort1.IsOpen Then
@@ -262,7 +267,9 @@ Partial Public Class GARVEVEL_APP
         data = Trim(data)
         data = Trim(data)
         TextBox_INPUT.AppendText(data)
-        parse_GPS = data.Split(GPS_parse_separator, StringSplitOptions.None)
+        ' The line's own array: the redraws below pump messages, and a line arriving meanwhile
+        ' must not change this one's fields. GPGGA_to_GPRMC is handed this array.
+        Dim parse_GPS As String() = data.Split(GPS_parse_separator, StringSplitOptions.None)
         ' A status line carries at least 11 fields; shorter lines are not processed
         If parse_GPS.Length < 11 Then Exit Sub
         Try
@@ -294,6 +301,7 @@ Partial Public Class GARVEVEL_APP
         End If
 
         If parse_GPS(0) = "'FIX V" Then
+            Me.parse_GPS = parse_GPS
             GPGGA_to_GPRMC()
             If CheckBox_COM.Checked Then
                 If SerialPort1.IsOpen Then
@@ -441,8 +449,12 @@ Partial Public Class GARVEVEL_APP
             SerialPort1.BaudRate = CType(ComboBox_Baud.SelectedItem, Integer)
             SerialPort1.ReadTimeout = 2000
 
-            'Try to open Serial Port
-            If SerialPort1.IsOpen = False Then SerialPort1.Open()
+            'Try to open Serial Port; a port in use or gone leaves it closed
+            Try
+                If SerialPort1.IsOpen = False Then SerialPort1.Open()
+            Catch ex As System.IO.IOException
+            Catch ex As UnauthorizedAccessException
+            End Try
 
             If SerialPort1.IsOpen = True Then
                 TextBox_INPUT.AppendText("'" & SerialPort1.PortName & vbNewLine)
@@ -572,6 +584,10 @@ Partial Public Class GARVEVEL_APP
         gfx.DrawString(char5, drawfont1, drawBrush1, drawPoint5, format1)
         gfx.DrawString(char6, drawfont1, drawBrush1, drawPoint6, format1)
         gfx.DrawString(char7, drawfont1, drawBrush1, drawPoint7, format1)
+        gfx.Dispose()
+        drawfont1.Dispose()
+        drawBrush1.Dispose()
+        format1.Dispose()
         Application.DoEvents()            ' Allow window to refresh
     End Sub
 
@@ -626,6 +642,10 @@ Partial Public Class GARVEVEL_APP
         gfx.DrawString(char12, drawfont1, drawBrush1, drawPoint12, format1)
         gfx.DrawString(char13, drawfont1, drawBrush1, drawPoint13, format1)
         gfx.DrawString(char14, drawfont1, drawBrush1, drawPoint14, format1)
+        gfx.Dispose()
+        drawfont1.Dispose()
+        drawBrush1.Dispose()
+        format1.Dispose()
         Application.DoEvents()            ' Allow window to refresh
     End Sub
 

@@ -15,24 +15,28 @@ Public Class DeviceTests
         Return Ui.Read(Function() form.TextBox_INPUT.Text.Substring(before)).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
+    Private Sub FillSettings()
+        form.RadioButton_SETTINGS.Checked = True
+        form.TextBox_SMS_NUMBER.Text = "+385911234567"
+        form.CheckBox_SMS_CENTER.Checked = True
+        form.TextBox_SMS_CENTER.Text = "+385980001234"
+        form.TextBox_SMS_FRQ.Text = "300"
+        form.TextBox_RADIUS.Text = "1000"
+        form.ComboBox_OUT1.SelectedIndex = 2
+        form.ComboBox_ONTIME_OUT1.SelectedIndex = 5
+        form.ComboBox_MEM.SelectedIndex = 3
+        form.ComboBox_DATA_MODE.SelectedIndex = 0
+        form.TextBox_APN.Text = "internet.example"
+        form.TextBox_User.Text = "user1"
+        form.TextBox_Pass.Text = "pass1"
+        form.TextBox_IP.Text = "127.0.0.1"
+        form.TextBox_APN_Port.Text = "8080"
+    End Sub
+
     <Fact>
     Public Sub ApplyThenClearThenReadGivesTheSettingsBack()
         Ui.Act(Sub()
-                   form.RadioButton_SETTINGS.Checked = True
-                   form.TextBox_SMS_NUMBER.Text = "+385911234567"
-                   form.CheckBox_SMS_CENTER.Checked = True
-                   form.TextBox_SMS_CENTER.Text = "+385980001234"
-                   form.TextBox_SMS_FRQ.Text = "300"
-                   form.TextBox_RADIUS.Text = "1000"
-                   form.ComboBox_OUT1.SelectedIndex = 2
-                   form.ComboBox_ONTIME_OUT1.SelectedIndex = 5
-                   form.ComboBox_MEM.SelectedIndex = 3
-                   form.ComboBox_DATA_MODE.SelectedIndex = 0
-                   form.TextBox_APN.Text = "internet.example"
-                   form.TextBox_User.Text = "user1"
-                   form.TextBox_Pass.Text = "pass1"
-                   form.TextBox_IP.Text = "127.0.0.1"
-                   form.TextBox_APN_Port.Text = "8080"
+                   FillSettings()
                    form.Button_APLLY_SETTINGS.PerformClick()
                End Sub)
         Assert.EndsWith("'ALL DONE" & vbCrLf, Ui.Read(Function() form.TextBox_INPUT.Text))
@@ -56,16 +60,23 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub ApplyWithoutIpAddressAsksForItAndWritesNothing()
-        Ui.Act(Sub()
-                   form.RadioButton_SETTINGS.Checked = True
-                   form.TextBox_IP.Text = ""
-               End Sub)
-        Dim before = Ui.Read(Function() form.TextBox_INPUT.TextLength)
-        Ui.Answer("OK")
-        Ui.Act(Sub() form.Button_APLLY_SETTINGS.PerformClick())
-        Assert.Equal({"ENTER IP ADDRESS"}, Ui.Messages)
-        Assert.Empty(NewLines(before))
+    Public Sub ApplyWithAMissingOrBadFieldAsksForItAndWritesNothing()
+        Dim faults As New Dictionary(Of String, Action) From {
+            {"ENTER IP ADDRESS", Sub() form.TextBox_IP.Text = ""},
+            {"ENTER TCP PORT", Sub() form.TextBox_APN_Port.Text = "80a0"},
+            {"ENTER SMS FRQ", Sub() form.TextBox_SMS_FRQ.Text = "-5"},
+            {"SELECT MEMORY RECORD INTERVAL", Sub() form.ComboBox_MEM.SelectedIndex = -1}}
+        For Each fault In faults
+            Ui.Act(Sub()
+                       FillSettings()
+                       fault.Value.Invoke()
+                   End Sub)
+            Dim before = Ui.Read(Function() form.TextBox_INPUT.TextLength)
+            Ui.Answer("OK")
+            Ui.Act(Sub() form.Button_APLLY_SETTINGS.PerformClick())
+            Assert.Equal({fault.Key}, Ui.Messages)
+            Assert.Empty(NewLines(before))
+        Next
     End Sub
 
     <Fact>
@@ -80,6 +91,19 @@ Public Class DeviceTests
         Assert.Equal("'255", NewLines(before).Last())
         Dim log = File.ReadAllLines(Path.Combine(Ui.WorkDir, "temp.log"))
         Assert.Equal({"101030,45.100200,15.200300,121.0m", "'S: 99", "'255"}, log.Skip(log.Length - 3))
+
+        ' A unit that stops answering ends the download after one unanswered request.
+        UsbHid.hidDisconnect()
+        before = Ui.Read(Function() form.TextBox_INPUT.TextLength)
+        Ui.Answer("OK")
+        Dim download = form.BeginInvoke(New Action(Sub() form.RadioButton_DOWNLOAD_MEMORY.Checked = True))
+        Dim ended = download.AsyncWaitHandle.WaitOne(TimeSpan.FromSeconds(30))
+        Assert.True(ended)
+        Ui.Act(Sub()
+                   HIDDLLInterface.ConnectToHID(form)
+                   form.RadioButton1.Checked = True
+               End Sub)
+        Assert.Equal({"'S: 2", "'S: 99"}, NewLines(before))
     End Sub
 
     <Fact>

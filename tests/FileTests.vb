@@ -14,7 +14,7 @@ Public Class FileTests
     End Sub
 
     Private Sub Fill()
-        Ui.Act(Sub() form.TextBox_INPUT.Text = "'S: 99" & vbCrLf & "101010,45.100000,15.200000,120.5m" & vbCrLf & "NO FIX" & vbCrLf &
+        Ui.Act(Sub() form.TextBox_INPUT.Text = "'S: 99" & vbCrLf & "101010,45.100000,15.200000,120.5m" & vbCrLf & "NO FIX" & vbCrLf & vbCrLf &
                                                "$GPRMC,101010,A,4506.0000,N,01512.0000,E,1,1,010101,1,W*00" & vbCrLf &
                                                "101030,45.100200,15.200300,121m" & vbCrLf)
     End Sub
@@ -25,7 +25,7 @@ Public Class FileTests
         Save("trip.txt")
         Dim text = File.ReadAllLines(Path.Combine(Ui.WorkDir, "trip.txt"))
         Assert.Contains("GARVEVEL APP v.1.30", text.First(Function(line) line.Contains("GARVEVEL APP")))
-        Assert.Equal({"101010,45.100000,15.200000,120.5m", "NO FIX", "101030,45.100200,15.200300,121m"}, text.Where(Function(line) Not line.StartsWith("'")))
+        Assert.Equal({"101010,45.100000,15.200000,120.5m", "NO FIX", "", "101030,45.100200,15.200300,121m"}, text.Where(Function(line) Not line.StartsWith("'")))
         Assert.Equal("'*********************************** END OF DATA *****************************", text(text.Length - 2))
         Assert.True(Ui.Read(Function() form.RadioButton1.Checked))
 

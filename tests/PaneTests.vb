@@ -57,7 +57,7 @@ Public Class PaneTests
     End Sub
 
     <Fact>
-    Public Sub ComEnableAsksForAPortThenForABaudRate()
+    Public Sub ComEnableAsksForAPortThenForABaudRateAndSaysWhenThePortWontOpen()
         Ui.Act(Sub()
                    form.ComboBox_COM.SelectedIndex = -1
                    form.ComboBox_Baud.SelectedIndex = -1
@@ -72,6 +72,15 @@ Public Class PaneTests
         Ui.Act(Sub() form.CheckBox_COM.Checked = True)
         Assert.Equal({"Select Baud Rate"}, Ui.Messages)
         Assert.False(Ui.Read(Function() form.CheckBox_COM.Checked))
+
+        ' A port that was listed at the start and is gone now.
+        Ui.Act(Sub()
+                   form.ComboBox_COM.SelectedIndex = form.ComboBox_COM.Items.Add("/dev/ttyGONE0")
+                   form.ComboBox_Baud.SelectedIndex = 3
+                   form.CheckBox_COM.Checked = True
+               End Sub)
+        Assert.EndsWith("'Can't open Serial Port" & vbCrLf, Ui.Read(Function() form.TextBox_INPUT.Text))
+        Ui.Act(Sub() form.CheckBox_COM.Checked = False)
     End Sub
 
     <Fact>

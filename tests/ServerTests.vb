@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
+Imports System.Threading
 Imports Microsoft.VisualBasic.PowerPacks
 
 ''' <summary>
@@ -60,6 +61,17 @@ Public Class ServerTests
             Send(client, "'FIX V,UTC:123522,LAT:4807.0440,N,LONG:01131.0040,E,ALT:545.60,0,0,BAT:4.10,SIQ:-75dBm")
             Assert.True(Ui.WaitFor(Function() Points().Length = replayed + 2))
             Assert.Equal({"11.516666667,48.117300000,545.40", "11.516733333,48.117400000,545.60"}, Points().Skip(replayed))
+
+            ' Two lines that wait while the form is busy: the second is taken while the first
+            ' one's bars are redrawn, and each still gives its own point.
+            form.BeginInvoke(New Action(Sub() Thread.Sleep(500)))
+            For Each line In {"'FIX V,UTC:123523,LAT:4807.0460,N,LONG:01131.0060,E,ALT:545.70,0,0,BAT:4.10,SIQ:-75dBm",
+                              "'FIX V,UTC:123524,LAT:4807.0480,N,LONG:01131.0080,E,ALT:545.80,0,0,BAT:4.10,SIQ:-75dBm"}
+                client.GetStream().Write(Encoding.ASCII.GetBytes(line & vbCrLf), 0, line.Length + 2)
+                Thread.Sleep(100)
+            Next
+            Assert.True(Ui.WaitFor(Function() Points().Length = replayed + 4))
+            Assert.Equal({"11.516766667,48.117433333,545.70", "11.516800000,48.117466667,545.80"}, Points().Skip(replayed + 2).OrderBy(Function(point) point))
         End Using
         Assert.True(Ui.WaitFor(Function() form.TextBox_INPUT.Text.EndsWith("'Remote client closed connection" & vbCrLf)))
 
