@@ -8,10 +8,10 @@ Partial Public Class GARVEVEL_APP
     Public Sub ResizeSignal(ByVal tempheight As Integer)
         ' The top moves so the bar's bottom edge stays at y 584; a height of 100 puts the top at
         ' 484.
-        Dim tempsize As Point = New Point((RectangleShape12.Location.X), (584 - tempheight))
-        Dim temploc As Point = New Point((RectangleShape12.Size.Width), (tempheight))
-        RectangleShape12.Location = tempsize
-        RectangleShape12.Size = temploc
+        Dim temp_position As Point = New Point(RectangleShape12.Location.X, 584 - tempheight)
+        Dim temp_size As Point = New Point(RectangleShape12.Size.Width, tempheight)
+        RectangleShape12.Location = temp_position
+        RectangleShape12.Size = temp_size
         ' Processes pending window messages so the resized bar is painted before the signal text
         ' is redrawn.
         Application.DoEvents()
