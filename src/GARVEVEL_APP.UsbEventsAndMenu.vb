@@ -15,7 +15,7 @@ Partial Public Class GARVEVEL_APP
     ''' End stops the process at once and skips any pending Finally blocks, so the HID link, serial
     ''' port, socket and mutex are all closed before this point.
     ''' </summary>
-    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub GARVEVEL_APP_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         HIDDLLInterface.DisconnectFromHID()
         If SerialPort1.IsOpen Then SerialPort1.Close()
         Winsock1.Close()

@@ -131,7 +131,7 @@ Partial Public Class GARVEVEL_APP
         InitializeComponent()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GARVEVEL_APP_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' initialize some parameters
         Application.EnableVisualStyles()
