@@ -14,7 +14,7 @@ Partial Public Class GARVEVEL_APP
             ' Listen needs the control closed, so any earlier listen or connection is dropped
             ' first.
             Winsock1.Close()            ' make sure the current connection is closed
-            temp_string = Winsock1.LocalIP.ToString
+            temp_string = Winsock1.LocalIP
             TextBox_INPUT.AppendText("'Local IP: " & temp_string & vbNewLine)
             Winsock1.LocalPort = CType(TextBox_TCP_Port.Text, Integer)
             TextBox_INPUT.AppendText("'Local Port: " & TextBox_TCP_Port.Text & vbNewLine)
@@ -32,7 +32,7 @@ Partial Public Class GARVEVEL_APP
             '===================================================================================
 
             ' GET THE NUMBER OF LINES
-            lineCount = System.IO.File.ReadAllLines((System.IO.Directory.GetCurrentDirectory() & "\1.txt")).Length
+            lineCount = System.IO.File.ReadAllLines(System.IO.Directory.GetCurrentDirectory() & "\1.txt").Length
 
             ' OPEN THE FILE TO START THE READING
             Dim objReader As New System.IO.StreamReader(System.IO.Directory.GetCurrentDirectory() & "\1.txt")
@@ -53,7 +53,6 @@ Partial Public Class GARVEVEL_APP
                 ' Trim removes only spaces, so the added CrLf survives and ends the line in the
                 ' text box.
                 data = objReader.ReadLine() & VbCrLf
-                data = Trim(data)
                 data = Trim(data)
                 TextBox_INPUT.AppendText(data)
                 Dim parse_GPS As String() = data.Split(GPS_parse_separator, StringSplitOptions.None)
@@ -246,7 +245,7 @@ Partial Public Class GARVEVEL_APP
         TextBox_INPUT.AppendText("'New connection established" & vbNewLine)
 
         'Wrte on the screen the IP address of the client
-        temp_string = Winsock1.RemoteHostIP.ToString()
+        temp_string = Winsock1.RemoteHostIP
         TextBox_INPUT.AppendText("'Remote IP: " & temp_string & vbNewLine)
 
         tcp_connected = 1
@@ -264,7 +263,6 @@ Partial Public Class GARVEVEL_APP
         Winsock1.GetData(data)                              ' Read the string that arrived 
 
         ' OK, Now we process the TCP_IP INPUT
-        data = Trim(data)
         data = Trim(data)
         TextBox_INPUT.AppendText(data)
         ' The line's own array: the redraws below pump messages, and a line arriving meanwhile
@@ -331,7 +329,7 @@ Partial Public Class GARVEVEL_APP
             'Parsing for battery voltage
             parse_GPS(9) = parse_GPS(9).Trim.Replace("'", "")
             parse_GPS(9) = parse_GPS(9).Trim.Replace("BAT:", "")
-            temp_uint = 10 * Double.Parse((parse_GPS(9)))
+            temp_uint = 10 * Double.Parse(parse_GPS(9))
             temp = 113 * (Double.Parse(parse_GPS(9)) - 2.5)
             If temp > 205 Then temp = 205
             If temp < 0 Then temp = 0
@@ -663,11 +661,11 @@ Partial Public Class GARVEVEL_APP
     ''' </summary>
     Public Sub ResizeBattery(ByVal tempheight As Integer)
         Dim temp_position As Point
-        Dim temp_size As Point
+        Dim temp_size As Size
 
         ' Change the battery bar
         temp_position = New Point(RectangleShape10.Location.X, 210 - tempheight)
-        temp_size = New Point(RectangleShape10.Size.Width, tempheight)
+        temp_size = New Size(RectangleShape10.Size.Width, tempheight)
         RectangleShape10.Location = temp_position
         RectangleShape10.Size = temp_size
 

@@ -9,7 +9,7 @@ Partial Public Class GARVEVEL_APP
         ' The top moves so the bar's bottom edge stays at y 584; a height of 100 puts the top at
         ' 484.
         Dim temp_position As Point = New Point(RectangleShape12.Location.X, 584 - tempheight)
-        Dim temp_size As Point = New Point(RectangleShape12.Size.Width, tempheight)
+        Dim temp_size As Size = New Size(RectangleShape12.Size.Width, tempheight)
         RectangleShape12.Location = temp_position
         RectangleShape12.Size = temp_size
         ' Processes pending window messages so the resized bar is painted before the signal text
