@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' The jobs that talk to the unit on the cable: READ, APPLY, DL MEM, FORMAT MEM, REAL TIME 1 and 2.
+''' What talks to the unit on the cable: READ, APPLY, DL MEM, FORMAT MEM, REAL TIME 1 and 2.
 ''' </summary>
 Public Class DeviceTests
 

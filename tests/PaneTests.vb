@@ -1,8 +1,7 @@
 Imports Microsoft.VisualBasic.PowerPacks
 
 ''' <summary>
-''' The jobs of the menu and panes that need no unit: SETTINGS, CLEAR, COM port ENABLE and the idle
-''' button.
+''' The menu and panes that need no unit: SETTINGS, CLEAR, COM port ENABLE and the idle button.
 ''' </summary>
 Public Class PaneTests
 
