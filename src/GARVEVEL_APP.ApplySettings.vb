@@ -138,17 +138,10 @@ Partial Public Class GARVEVEL_APP
 
         ' With nothing selected (-1) the user is asked to select a data mode, as for the output
         ' mode above.
-        If ComboBox_DATA_MODE.SelectedIndex >= 0 Then
-
-            If ComboBox_DATA_MODE.SelectedIndex = 0 Then
-                gprs_mode = &H0
-            ElseIf ComboBox_DATA_MODE.SelectedIndex = 1 Then
-                gprs_mode = &H1
-            Else
-                If MsgBox("SELECT DATA MODE", vbExclamation + vbOKOnly, "MESSAGE") = MsgBoxResult.Ok Then
-                    Exit Sub
-                End If
-            End If
+        If ComboBox_DATA_MODE.SelectedIndex = 0 Then
+            gprs_mode = &H0
+        ElseIf ComboBox_DATA_MODE.SelectedIndex = 1 Then
+            gprs_mode = &H1
         Else
             If MsgBox("SELECT DATA MODE", vbExclamation + vbOKOnly, "MESSAGE") = MsgBoxResult.Ok Then
                 Exit Sub
